@@ -1,35 +1,33 @@
 Public Class SioPortSettingTests
 
     ''' <summary>
-    ''' 設定ダイアログでは番号を 7 にして button を押し、メッセージボックスは閉じる。
-    ''' ダイアログに出ていた番号とボックスの見出しを shown に記録する
+    ''' 設定ファイルのない状態でシリアルポート設定を開き、番号を 7 にして button を押す。
+    ''' ダイアログに出ていた番号、メッセージボックスの見出し、その後のフォームのポートを返す
     ''' </summary>
-    Private Shared Function Answer(ByVal button As String, ByVal shown As List(Of String)) As Timer
-        Return AnswerModals(Sub(f)
-                                If TypeOf f Is SioPortSettingForm Then
-                                    Dim field = CType(f.Controls("PortNoNumericUpDown"), NumericUpDown)
-                                    shown.Add(field.Value.ToString)
-                                    field.Value = 7
-                                    CType(f.Controls(button), Button).PerformClick()
-                                Else
-                                    shown.Add(f.Text)
-                                    f.Close()
-                                End If
-                            End Sub)
+    Private Shared Function SetPortTo7(ByVal button As String) As List(Of String)
+        File.Delete(SettingFile)
+        Dim shown As New List(Of String)
+        Using form As New MainMenuForm, answerer = AnswerModals(
+            Sub(f)
+                If TypeOf f Is SioPortSettingForm Then
+                    Dim field = CType(f.Controls("PortNoNumericUpDown"), NumericUpDown)
+                    shown.Add(field.Value.ToString)
+                    field.Value = 7
+                    CType(f.Controls(button), Button).PerformClick()
+                Else
+                    shown.Add(f.Text)
+                    f.Close()
+                End If
+            End Sub)
+            CType(form.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems(0).PerformClick()
+            shown.Add(CStr(GetField(form, "_sioPort")))
+        End Using
+        Return shown
     End Function
-
-    Private Shared Sub ClickPortSetting(ByVal form As MainMenuForm)
-        CType(form.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems(0).PerformClick()
-    End Sub
 
     <Fact>
     Public Sub OkSavesThePortThatTheNextStartReads()
-        File.Delete(SettingFile)
-        Dim shown As New List(Of String)
-        Using form As New MainMenuForm, answerer = Answer("OkButton", shown)
-            ClickPortSetting(form)
-        End Using
-        Assert.Equal({"3", "確認"}, shown)
+        Assert.Equal({"3", "確認", "COM7"}, SetPortTo7("OkButton"))
         Assert.Equal("COM7", File.ReadAllLines(SettingFile)(0))
         Using nextStart As New MainMenuForm
             Run(nextStart, "readSioSetting")
@@ -40,13 +38,7 @@ Public Class SioPortSettingTests
 
     <Fact>
     Public Sub CancelChangesNothing()
-        File.Delete(SettingFile)
-        Dim shown As New List(Of String)
-        Using form As New MainMenuForm, answerer = Answer("CancelButton1", shown)
-            ClickPortSetting(form)
-            Assert.Equal("COM3", GetField(form, "_sioPort"))
-        End Using
-        Assert.Equal({"3"}, shown)
+        Assert.Equal({"3", "COM3"}, SetPortTo7("CancelButton1"))
         Assert.False(File.Exists(SettingFile))
     End Sub
 
