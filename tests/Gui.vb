@@ -5,7 +5,7 @@ Friend Module Gui
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ''' <summary>
-    ''' スタンドインのポート (.ci/run と test.sh が SPP_PORT に入れる)
+    ''' スタンドインのポート (test.sh が SPP_PORT に入れる)
     ''' </summary>
     Friend ReadOnly SppPort As String = Environment.GetEnvironmentVariable("SPP_PORT")
 
