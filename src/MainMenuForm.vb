@@ -120,21 +120,26 @@ Public Class MainMenuForm
 
         ret = sioFormInst.GetRet
         portNo = sioFormInst.SioPortNo
+        sioFormInst.Dispose()
 
         If ret = True Then
             _sioPort = "COM" + portNo.ToString
             '設定の保存
-            writeSioSetting()
-            ' The new port is only saved here; the open port is not changed until the next start.
-            MessageBox.Show("アプリを立ち上げ直してください!", "確認", MessageBoxButtons.OK)
+            If writeSioSetting() Then
+                ' The new port is only saved here; the open port is not changed until the next start.
+                MessageBox.Show("アプリを立ち上げ直してください!", "確認", MessageBoxButtons.OK)
+            Else
+                MessageBox.Show("シリアルポート設定を保存出来ません。", "えらー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         End If
     End Sub
 
     ''' <summary>
     ''' シリアル設定ファイルに書き込む
     ''' </summary>
+    ''' <returns>書き込めた時 True</returns>
     ''' <remarks></remarks>
-    Private Sub writeSioSetting()
+    Private Function writeSioSetting() As Boolean
         Const cFname As String = "sio.dll"
 
         Dim dr As String
@@ -143,16 +148,16 @@ Public Class MainMenuForm
         dr = AppDomain.CurrentDomain.SetupInformation.ApplicationBase
         fName = dr + cFname
 
-        ' Write failures are ignored, so the old setting can remain on disk.
         Try
             '書き込む
             Using sw As StreamWriter = New StreamWriter(fName, False, System.Text.Encoding.GetEncoding("Shift_JIS"))
                 sw.WriteLine(_sioPort)
             End Using
         Catch ex As Exception
-
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' シリアル設定を読み込む

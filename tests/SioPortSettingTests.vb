@@ -1,11 +1,10 @@
 Public Class SioPortSettingTests
 
     ''' <summary>
-    ''' 設定ファイルのない状態でシリアルポート設定を開き、番号を 7 にして button を押す。
+    ''' シリアルポート設定を開き、番号を 7 にして button を押す。
     ''' ダイアログに出ていた番号、メッセージボックスの見出し、その後のフォームのポートを返す
     ''' </summary>
     Private Shared Function SetPortTo7(ByVal button As String) As List(Of String)
-        File.Delete(SettingFile)
         Dim shown As New List(Of String)
         Using form As New MainMenuForm, answerer = AnswerModals(
             Sub(f)
@@ -27,6 +26,7 @@ Public Class SioPortSettingTests
 
     <Fact>
     Public Sub OkSavesThePortThatTheNextStartReads()
+        File.Delete(SettingFile)
         Assert.Equal({"3", "確認", "COM7"}, SetPortTo7("OkButton"))
         Assert.Equal("COM7", File.ReadAllLines(SettingFile)(0))
         Using nextStart As New MainMenuForm
@@ -38,8 +38,19 @@ Public Class SioPortSettingTests
 
     <Fact>
     Public Sub CancelChangesNothing()
+        File.Delete(SettingFile)
         Assert.Equal({"3", "COM3"}, SetPortTo7("CancelButton1"))
         Assert.False(File.Exists(SettingFile))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedSaveIsReportedAndNotAskedToRestart()
+        Directory.CreateDirectory(SettingFile)
+        Try
+            Assert.Equal({"3", "えらー", "COM7"}, SetPortTo7("OkButton"))
+        Finally
+            Directory.Delete(SettingFile)
+        End Try
     End Sub
 
     <Fact>
