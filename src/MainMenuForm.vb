@@ -72,7 +72,7 @@ Public Class MainMenuForm
         For i As Integer = 0 To s.Length - 1
             cd = s.Substring(i, 1)
             ' A line feed becomes Enter, so each newline-terminated scan is submitted.
-            If cd = Chr(&HA) Then
+            If cd = vbLf Then
                 System.Windows.Forms.SendKeys.Send("{ENTER}")
             ElseIf cd = "(" Or cd = ")" Or cd = "+" Or cd = "^" Or cd = "%" Or cd = "~" Or cd = "{" Or cd = "}" Then
                 System.Windows.Forms.SendKeys.Send(" ")
